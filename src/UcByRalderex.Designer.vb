@@ -51,6 +51,7 @@ Partial Class UCByRalderex
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Transparent
         Me.Controls.Add(Me.ListView1)
+        Me.MinimumSize = New System.Drawing.Size(240, 211)
         Me.Name = "UCByRalderex"
         Me.Size = New System.Drawing.Size(240, 211)
         Me.ResumeLayout(False)
