@@ -9,7 +9,7 @@ Public Class UCByRalderexTests
         For Each FileName As String In FileNames
             If FileName.EndsWith(".png") OrElse FileName.EndsWith(".jpg") Then
                 Using Picture As New System.Drawing.Bitmap(20, 10)
-                    Picture.Save(Path.Combine(FolderPath, FileName), If(FileName.EndsWith(".png"), System.Drawing.Imaging.ImageFormat.Png, System.Drawing.Imaging.ImageFormat.Jpeg))
+                    Picture.Save(Path.Combine(FolderPath, FileName))
                 End Using
             Else
                 File.WriteAllText(Path.Combine(FolderPath, FileName), "x")
