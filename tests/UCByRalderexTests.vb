@@ -47,10 +47,12 @@ Public Class UCByRalderexTests
     End Sub
 
     <Fact>
-    Public Sub FilLvWithImageShowsOnlyThatExtensionAsLargeIcons()
+    Public Sub FilLvWithImageReplacesTheListWithOnlyThatExtensionAsLargeIcons()
         Dim Ctl As New UCByRalderex
         Dim ListView1 As ListView = Ctl.Controls(0)
-        Ctl.filLvWithImage("png", NewFolder("a.png", "b.png", "c.jpg", "d.txt"))
+        Dim FolderPath As String = NewFolder("a.png", "b.png", "c.jpg", "d.txt")
+        Ctl.ListFolder(FolderPath)
+        Ctl.filLvWithImage("png", FolderPath)
         Assert.Equal({"a.png", "b.png"}, ItemNames(ListView1))
         Assert.Equal(View.LargeIcon, ListView1.View)
         For Each Itm As ListViewItem In ListView1.Items
